@@ -109,7 +109,7 @@ pls:
 
     Private Sub Button21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button21.Click
 
-        For Each lin As String In Split(TextBox8.Text, vbCrLf)
+        For Each lin As String In TextBox8.Lines
             If lin <> "" Then
                 dt2.Rows.Add()
                 dt2.Item(1, dt2.Rows.Count - 1).Value = "追加"
@@ -739,6 +739,11 @@ pls:
             MessageBox.Show(e.Error.Message, _
                 Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
+    End Sub
+
+    Private Sub aTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aTimer.Tick, ktimer.Tick
+        CType(sender, Timer).Stop()
+        Me.Activate()
     End Sub
 
     Private Sub TextBox11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox8.KeyDown
