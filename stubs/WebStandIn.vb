@@ -82,15 +82,20 @@ Public Module WebStandIn
             p.Words.Any(Function(w) w.IndexOf(word, StringComparison.OrdinalIgnoreCase) >= 0)
     End Function
 
+    ''' <summary>The words of the given pages, each with the pages that carry it, most carried first.</summary>
+    Private Function WordsByPages(ByVal among As IEnumerable(Of Page)) As IEnumerable(Of IGrouping(Of String, String))
+        Return among.SelectMany(Function(p) p.Words.Distinct()).GroupBy(Function(w) w).OrderByDescending(Function(g) g.Count())
+    End Function
+
     ''' <summary>A result page: the count of matches, up to five related searches, and the best n matches.</summary>
     Private Function Search(ByVal q As String, ByVal n As Integer) As String
         Dim terms() As String = q.Split(Spaces, StringSplitOptions.RemoveEmptyEntries)
         'タイトルに多く含む順
         Dim hits = pages.Where(Function(p) terms.All(Function(t) Has(p, t))).
             OrderByDescending(Function(p) terms.Count(Function(t) p.Title.IndexOf(t, StringComparison.OrdinalIgnoreCase) >= 0)).ToList()
-        Dim related = hits.SelectMany(Function(p) p.Words.Distinct()).
-            Where(Function(w) Not terms.Any(Function(t) String.Equals(t, w, StringComparison.OrdinalIgnoreCase))).
-            GroupBy(Function(w) w).OrderByDescending(Function(g) g.Count()).Take(5).Select(Function(g) q & " " & g.Key).ToList()
+        Dim related = WordsByPages(hits).
+            Where(Function(g) Not terms.Any(Function(t) String.Equals(t, g.Key, StringComparison.OrdinalIgnoreCase))).
+            Take(5).Select(Function(g) q & " " & g.Key).ToList()
         Dim sb As New StringBuilder("<html><body><p>約" & hits.Count.ToString("#,0") & "件</p>")
         If related.Count > 0 Then
             sb.Append("<dl><dt>関連検索：</dt><dd>")
@@ -109,7 +114,7 @@ Public Module WebStandIn
     Private Function Ranking() As String
         Dim sb As New StringBuilder("<html><body><ol>")
         Dim rank As Integer = 0
-        For Each g In pages.SelectMany(Function(p) p.Words.Distinct()).GroupBy(Function(w) w).OrderByDescending(Function(x) x.Count())
+        For Each g In WordsByPages(pages)
             rank += 1
             sb.Append("<li><span class=""ranking" & rank & """>" & rank & "</span><span class=""score"">" & g.Count() & "</span><a href=""/search?p=" & HttpUtility.UrlEncode(g.Key) & """>" & HttpUtility.HtmlEncode(g.Key) & "</a><p class=""description"">" & g.Count() & "件のページ</p></li>")
         Next
