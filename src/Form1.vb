@@ -16,6 +16,7 @@ Public Class Form1
     Dim ccode As String = "http://www.vendor.example/newact/auc/keyword/"
     Dim oldccode As String = "http://www.vendor.example/muryou/keyword/"
     Dim kigen As String = "360"
+    Dim limit As Decimal = 0
     Dim gtaiki As Integer = 1000
     Dim ameurl As String = "http://www.vendor.example/ame/index.php?id=YOUR_LIST_ID"
     Dim keyurl As String = "http://www.vendor.example/key/index.php?id=YOUR_KEY_ID"
@@ -98,6 +99,7 @@ pls:
 
         Else
             MsgBox("Yahooデイリーワードランキングにアクセスできませんでした")
+            Exit Sub
         End If
 
         MsgBox("キーワードの収集が完了しました")
@@ -150,6 +152,8 @@ pls:
             sw.Write(TextBox5.Text)
             sw.Close()
         Catch ex As Exception
+            MsgBox("保存できませんでした" & vbCrLf & ex.Message)
+            Exit Sub
         End Try
 
         Try
@@ -178,6 +182,8 @@ pls:
             sw.Write(data)
             sw.Close()
         Catch ex As Exception
+            MsgBox("保存できませんでした" & vbCrLf & ex.Message)
+            Exit Sub
         End Try
 
         MsgBox("保存しました")
@@ -193,6 +199,8 @@ pls:
             '結果の返し方に注意！
             If c < 0 Then
                 e.SortResult = -1
+            ElseIf c = 0 Then
+                e.SortResult = 0
             Else
                 e.SortResult = 1
             End If
@@ -283,7 +291,7 @@ pls:
                     Dim kcount As Long = rsite(key)
                     BackgroundWorker1.ReportProgress(-2, key & vbTab & key)
 
-                    If TextBox5.Text > kcount Then
+                    If limit > kcount Then
                         BackgroundWorker1.ReportProgress(kcount, "Yahoo" & vbTab & key & vbTab & key)
                     End If
 
@@ -294,7 +302,7 @@ pls:
                         keyw = System.Web.HttpUtility.HtmlDecode(keyw)
                         BackgroundWorker1.ReportProgress(-2, key & vbTab & keyw)
                         kcount = rsite(keyw)
-                        If TextBox5.Text > kcount Then
+                        If limit > kcount Then
                             BackgroundWorker1.ReportProgress(kcount, "Yahoo" & vbTab & oldkey & vbTab & keyw)
                         End If
                         mat = mat.NextMatch
@@ -378,7 +386,7 @@ pls:
                 Dim kcount As Long = rsite(keyw)
                 BackgroundWorker1.ReportProgress(-2, keyword & vbTab & keyw)
 
-                If TextBox5.Text > kcount Then
+                If limit > kcount Then
                     BackgroundWorker1.ReportProgress(kcount, "Yahoo" & vbTab & oldkey & vbTab & keyw)
                 End If
                 mat = mat.NextMatch
@@ -412,7 +420,7 @@ pls:
                 Dim kcount As Long = rsite(keyw)
                 BackgroundWorker1.ReportProgress(-2, keyword & vbTab & keyw)
 
-                If TextBox5.Text > kcount Then
+                If limit > kcount Then
                     BackgroundWorker1.ReportProgress(kcount, "Yahoo" & vbTab & oldkey & vbTab & keyw)
                 End If
                 mat = mat.NextMatch
@@ -508,6 +516,8 @@ pls:
             sw.Write(data)
             sw.Close()
         Catch ex As Exception
+            MsgBox("保存できませんでした" & vbCrLf & ex.Message)
+            Exit Sub
         End Try
 
         MsgBox("順位表にコピー、保存しました")
@@ -593,6 +603,8 @@ pls:
             sw.Write(data)
             sw.Close()
         Catch ex As Exception
+            MsgBox("保存できませんでした" & vbCrLf & ex.Message)
+            Exit Sub
         End Try
         MsgBox("順位表を削除、保存しました")
     End Sub
@@ -602,7 +614,7 @@ pls:
             Me.Close()
             Exit Sub
         End If
-        If dt3.Rows.Count = 0 Then
+        If dt3.Rows.Count = 0 Or BackgroundWorker2.IsBusy Then
 
             Exit Sub
         End If
@@ -611,7 +623,7 @@ pls:
 
         '順位表からキーワードと、サイトを取り出す
         For i As Integer = 0 To dt3.Rows.Count - 1
-            If Not dt3.Item(1, i).Value = "" Then
+            If Not dt3.Item(1, i).Value & dt3.Item(2, i).Value & dt3.Item(3, i).Value = "" Then
                 ht.Add(dt3.Item(1, i).Value + vbTab + dt3.Item(2, i).Value + vbTab + dt3.Item(3, i).Value + vbTab + dt3.Item(4, i).Value + vbTab + dt3.Item(5, i).Value + vbTab + dt3.Item(6, i).Value + vbTab + dt3.Item(7, i).Value + vbTab + dt3.Item(8, i).Value)
 
             End If
@@ -633,7 +645,7 @@ pls:
 
         MsgBox("順位チェック開始します")
 
-        If BackgroundWorker1.IsBusy <> True Then
+        If BackgroundWorker2.IsBusy <> True Then
             BackgroundWorker2.RunWorkerAsync()
         End If
 
@@ -729,6 +741,7 @@ pls:
                 sw.Write(data)
                 sw.Close()
             Catch ex As Exception
+                MsgBox("保存できませんでした" & vbCrLf & ex.Message)
             End Try
 
 
@@ -744,6 +757,11 @@ pls:
     Private Sub aTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles aTimer.Tick, ktimer.Tick
         CType(sender, Timer).Stop()
         Me.Activate()
+    End Sub
+
+    '競合サイト数のしきい値はUIスレッドで読む
+    Private Sub TextBox5_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox5.TextChanged
+        limit = If(IsNumeric(TextBox5.Text), CDec(TextBox5.Text), 0)
     End Sub
 
     Private Sub TextBox11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox8.KeyDown
@@ -783,11 +801,12 @@ pls:
     Public Function getwebpagesource(ByVal URL As String, ByRef source As String, ByVal charCode As String) As Boolean
 
         Dim responseStream As Stream
+        Dim response As HttpWebResponse = Nothing
         Try
             'Web要求オブジェクトを生成
             Dim request As WebRequest = WebRequest.Create(URL)
             'サーバから応答を受信するためのWebResponseオブジェクトを取得
-            Dim response As HttpWebResponse = CType(request.GetResponse(), HttpWebResponse)
+            response = CType(request.GetResponse(), HttpWebResponse)
             'Webページのデータを読み取るためのStreamオブジェクトを取得
             responseStream = response.GetResponseStream()
             'ResponseStreamの中身を読み取るためのStreamReaderオブジェクトを生成
@@ -804,6 +823,8 @@ pls:
 
         Catch ex As Exception
             getwebpagesource = False
+        Finally
+            If response IsNot Nothing Then response.Close()
         End Try
 
     End Function
@@ -1153,7 +1174,7 @@ sjs:
 
     End Function
     Private Sub rphp(ByVal content As String)
-        Dim sendData As String = "content=" & content
+        Dim sendData As String = "content=" & System.Web.HttpUtility.UrlEncode(content, System.Text.Encoding.Default)
 
         '文字列をByte型配列に変換する
         Dim byteData As Byte() = System.Text.Encoding.Default.GetBytes(sendData)
@@ -1181,6 +1202,7 @@ sjs:
         
             'サーバーからの応答を受信するためのWebResponseオブジェクトを取得
             Dim response As System.Net.WebResponse = rHp.GetResponse()
+            response.Close()
 
         Catch ex As Exception
 

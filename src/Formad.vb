@@ -39,6 +39,8 @@ Public Class Formad
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            If objResp IsNot Nothing Then objResp.Close()
         End Try
     End Function
     Private Function rand() As Integer

@@ -37,6 +37,10 @@ Public Class WebJobTests
         '初心者 (9件) と 初心者 方法 (4件) はしきい値未満でない。すでにある行は重ねない
         Assert.Equal({"Yahoo|初心者|初心者 SEO| 2", "Yahoo|初心者|初心者 アフィリエイト| 3",
                       "Yahoo|初心者|初心者 キーワード| 2", "Yahoo|初心者|初心者 選び方| 2"}, Rows("dt2", 1, 4))
+        '空のしきい値では何も加えず、検索は最後まで進む
+        CType(Part(form1, "TextBox5"), TextBox).Text = ""
+        RunWorker("BackgroundWorker1", "処理が完了しました")
+        Assert.Equal(4, Rows("dt2", 1, 4).Length)
     End Sub
 
     <Fact>
