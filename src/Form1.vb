@@ -189,7 +189,7 @@ pls:
         MsgBox("保存しました")
     End Sub
 
-    Private Sub DataGridView1_SortCompare(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs) Handles dt2.SortCompare
+    Private Sub dt2_SortCompare(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewSortCompareEventArgs) Handles dt2.SortCompare
         'ソートする列が"競合サイト数"列のとき
         If e.Column.HeaderText = "競合サイト数" Then
             '文字列から数値に変換
@@ -764,7 +764,7 @@ pls:
         limit = If(IsNumeric(TextBox5.Text), CDec(TextBox5.Text), 0)
     End Sub
 
-    Private Sub TextBox11_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox8.KeyDown
+    Private Sub TextBox8_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox8.KeyDown
         If e.KeyCode = Keys.A And e.Control = True Then
 
             TextBox8.SelectAll()

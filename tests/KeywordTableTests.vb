@@ -43,15 +43,15 @@ Public Class KeywordTableTests
     <Fact>
     Public Sub SortsCompetingSitesAsNumbers()
         Dim compare As New DataGridViewSortCompareEventArgs(dt2.Columns(4), " 900", " 1000", 0, 1)
-        Run(form1, "DataGridView1_SortCompare", dt2, compare)
+        Run(form1, "dt2_SortCompare", dt2, compare)
         Assert.True(compare.Handled)
         Assert.Equal(-1, compare.SortResult)
         compare = New DataGridViewSortCompareEventArgs(dt2.Columns(4), " 1000", " 900", 0, 1)
-        Run(form1, "DataGridView1_SortCompare", dt2, compare)
+        Run(form1, "dt2_SortCompare", dt2, compare)
         Assert.Equal(1, compare.SortResult)
         'ほかの列は既定の並べ替えのまま
         compare = New DataGridViewSortCompareEventArgs(dt2.Columns(2), "900", "1000", 0, 1)
-        Run(form1, "DataGridView1_SortCompare", dt2, compare)
+        Run(form1, "dt2_SortCompare", dt2, compare)
         Assert.False(compare.Handled)
     End Sub
 
@@ -88,7 +88,7 @@ Public Class KeywordTableTests
     Public Sub CtrlASelectsAllTypedText()
         Dim box As TextBox = Part(form1, "TextBox8")
         box.Text = "seo blog"
-        Run(form1, "TextBox11_KeyDown", box, New KeyEventArgs(Keys.Control Or Keys.A))
+        Run(form1, "TextBox8_KeyDown", box, New KeyEventArgs(Keys.Control Or Keys.A))
         Assert.Equal(box.Text.Length, box.SelectionLength)
     End Sub
 End Class
