@@ -172,10 +172,10 @@ pls:
                 Dim zen As String = dt3.Item(5, r).Value
                 Dim mae As String = dt3.Item(6, r).Value
                 Dim saranimae As String = dt3.Item(7, r).Value
-                Dim momottomae As String = dt3.Item(8, r).Value
+                Dim mottomae As String = dt3.Item(8, r).Value
 
 
-                data = data & atitle & vbTab & aurl & vbTab & akey & vbTab & kekka & vbTab & zen & vbTab & mae & vbTab & saranimae & vbTab & momottomae & vbCrLf
+                data = data & atitle & vbTab & aurl & vbTab & akey & vbTab & kekka & vbTab & zen & vbTab & mae & vbTab & saranimae & vbTab & mottomae & vbCrLf
 
             Next
             Dim sw As StreamWriter = New StreamWriter(cpath & "\site.txt", False, System.Text.Encoding.Default)
@@ -435,7 +435,7 @@ pls:
     Private Function rsite(ByVal keyword As String)
         Dim source As String = ""
         Dim enkey As String = System.Web.HttpUtility.UrlEncode(keyword)
-        Dim ykey As String = ""
+        Dim kcount As String = ""
         Dim gkey As String = ""
         Dim yurl As String = ""
         yurl = "http://search.yahoo.co.jp/search?p=" & enkey
@@ -447,16 +447,16 @@ pls:
             Dim dmat As Match = dreg.Match(source)
 
             If dmat.Success = True Then
-                ykey = dmat.Groups(1).Value
+                kcount = dmat.Groups(1).Value
             End If
         End If
 
-        If ykey = "" Then
-            ykey = "0"
+        If kcount = "" Then
+            kcount = "0"
         End If
 
         System.Threading.Thread.Sleep(1000)
-        Return ykey
+        Return kcount
     End Function
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
@@ -506,9 +506,9 @@ pls:
                 Dim zen As String = dt3.Item(5, r).Value
                 Dim mae As String = dt3.Item(6, r).Value
                 Dim saranimae As String = dt3.Item(7, r).Value
-                Dim momottomae As String = dt3.Item(8, r).Value
+                Dim mottomae As String = dt3.Item(8, r).Value
 
-                data = data & atitle & vbTab & aurl & vbTab & akey & vbTab & kekka & vbTab & zen & vbTab & mae & vbTab & saranimae & vbTab & momottomae & vbCrLf
+                data = data & atitle & vbTab & aurl & vbTab & akey & vbTab & kekka & vbTab & zen & vbTab & mae & vbTab & saranimae & vbTab & mottomae & vbCrLf
 
             Next
 
@@ -593,9 +593,9 @@ pls:
                 Dim zen As String = dt3.Item(5, r).Value
                 Dim mae As String = dt3.Item(6, r).Value
                 Dim saranimae As String = dt3.Item(7, r).Value
-                Dim momottomae As String = dt3.Item(8, r).Value
+                Dim mottomae As String = dt3.Item(8, r).Value
 
-                data = data & atitle & vbTab & aurl & vbTab & akey & vbTab & kekka & vbTab & zen & vbTab & mae & vbTab & saranimae & vbTab & momottomae & vbCrLf
+                data = data & atitle & vbTab & aurl & vbTab & akey & vbTab & kekka & vbTab & zen & vbTab & mae & vbTab & saranimae & vbTab & mottomae & vbCrLf
 
             Next
 
@@ -675,27 +675,27 @@ pls:
         Dim atitle As String = Split(e.UserState, vbTab)(0)
         Dim aurl As String = Split(e.UserState, vbTab)(1)
         Dim akey As String = Split(e.UserState, vbTab)(2)
-        Dim zen As String = Split(e.UserState, vbTab)(8)
-        Dim mae As String = Split(e.UserState, vbTab)(3)
-        Dim saranimae As String = Split(e.UserState, vbTab)(4)
-        Dim momottomae As String = Split(e.UserState, vbTab)(5)
-        Dim kiroku As String = Split(e.UserState, vbTab)(6)
+        Dim kekka As String = Split(e.UserState, vbTab)(8)
+        Dim zen As String = Split(e.UserState, vbTab)(3)
+        Dim mae As String = Split(e.UserState, vbTab)(4)
+        Dim saranimae As String = Split(e.UserState, vbTab)(5)
+        Dim mottomae As String = Split(e.UserState, vbTab)(6)
 
         dt3.Rows.Add()
         dt3.Item(1, dt3.Rows.Count - 1).Value = atitle
         dt3.Item(2, dt3.Rows.Count - 1).Value = aurl
         dt3.Item(3, dt3.Rows.Count - 1).Value = akey
-        dt3.Item(4, dt3.Rows.Count - 1).Value = zen
-        dt3.Item(5, dt3.Rows.Count - 1).Value = mae
-        dt3.Item(6, dt3.Rows.Count - 1).Value = saranimae
-        dt3.Item(7, dt3.Rows.Count - 1).Value = momottomae
-        dt3.Item(8, dt3.Rows.Count - 1).Value = kiroku
+        dt3.Item(4, dt3.Rows.Count - 1).Value = kekka
+        dt3.Item(5, dt3.Rows.Count - 1).Value = zen
+        dt3.Item(6, dt3.Rows.Count - 1).Value = mae
+        dt3.Item(7, dt3.Rows.Count - 1).Value = saranimae
+        dt3.Item(8, dt3.Rows.Count - 1).Value = mottomae
 
         Try
-        If CInt(zen) > CInt(mae) Then
+        If CInt(kekka) > CInt(zen) Then
             dt3.Item(4, dt3.Rows.Count - 1).Style.ForeColor = Color.Blue
 
-        ElseIf CInt(zen) < CInt(mae) Then
+        ElseIf CInt(kekka) < CInt(zen) Then
             dt3.Item(4, dt3.Rows.Count - 1).Style.ForeColor = Color.Red
 
         End If
@@ -731,9 +731,9 @@ pls:
                     Dim zen As String = dt3.Item(5, r).Value
                     Dim mae As String = dt3.Item(6, r).Value
                     Dim saranimae As String = dt3.Item(7, r).Value
-                    Dim momottomae As String = dt3.Item(8, r).Value
+                    Dim mottomae As String = dt3.Item(8, r).Value
 
-                    data = data & atitle & vbTab & aurl & vbTab & akey & vbTab & kekka & vbTab & zen & vbTab & mae & vbTab & saranimae & vbTab & momottomae & vbCrLf
+                    data = data & atitle & vbTab & aurl & vbTab & akey & vbTab & kekka & vbTab & zen & vbTab & mae & vbTab & saranimae & vbTab & mottomae & vbCrLf
 
                 Next
 
@@ -1021,12 +1021,12 @@ pls:
         Dim kekka As String = ""
         Dim atkey As String = System.Web.HttpUtility.UrlEncode(keyword)
         atkey = atkey.ToUpper
-        Dim gurl As String = ""
+        Dim yurl As String = ""
 
-        gurl = " http://search.yahoo.co.jp/search?p=" & atkey & "&aq=-1&oq=&ei=UTF-8&n=100&x=wrt"
+        yurl = " http://search.yahoo.co.jp/search?p=" & atkey & "&aq=-1&oq=&ei=UTF-8&n=100&x=wrt"
 
         Dim count As Integer = 1
-        If getwebpagesource(gurl, source, "utf-8") = True Then
+        If getwebpagesource(yurl, source, "utf-8") = True Then
             source = seiki("<div id=""web""><h2>ウェブ</h2>(.*?)</ol>", source)
 
             Dim reg As New Regex("</div><em>(.*?)</em></li>", RegexOptions.Singleline)

@@ -64,7 +64,7 @@ Public Class Formad
         End If
         Dim urlarray As New ArrayList
         Dim outsource As String = ""
-        Dim sjsut As String
+        Dim showurl As String
         Dim sline As String
         If getwebpagesource(adurl, outsource, "shift_jis") Then
             If outsource = "" Then
@@ -80,10 +80,10 @@ Public Class Formad
             If urlarray.Count > 0 Then
                 ' A random byte (0-255) modulo the list size picks the address; e.g. byte 203 with
                 ' 5 addresses gives index 3. Entries past index 255 are never chosen.
-                sjsut = urlarray(ranarray(0) Mod urlarray.Count)
+                showurl = urlarray(ranarray(0) Mod urlarray.Count)
                 ranarray.RemoveAt(0)
 
-                Wb.Navigate(sjsut)
+                Wb.Navigate(showurl)
                 ' Load does not return until the page reports Complete. DoEvents keeps messages
                 ' flowing so the browser can progress.
                 While Not (Wb.ReadyState = WebBrowserReadyState.Complete)
