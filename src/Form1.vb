@@ -48,7 +48,6 @@ Public Class Form1
             sr.Close()
             For Each sitedata As String In Split(filedata, vbCrLf)
                 If sitedata <> "" Then
-                    Dim rcount As Integer = dt3.Rows.Count
                     dt3.Rows.Add()
                     dt3.Item(1, dt3.Rows.Count - 1).Value = Split(sitedata, vbTab)(0)
                     dt3.Item(2, dt3.Rows.Count - 1).Value = Split(sitedata, vbTab)(1)
@@ -77,7 +76,6 @@ Public Class Form1
             Dim score As String
             score = "<span class=""ranking.*?"">.*?<span class=""score"">(.*?)</span>.*?<a href.*?>(.*?)</a>.*?<p class=""description"">(.*?)</p>.*?</li>"
 
-            Dim atmp As Integer = 1
             Dim reg As New Regex(score, RegexOptions.Singleline)
 
             Dim mat As Match = reg.Match(source1)
@@ -122,7 +120,6 @@ pls:
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
         Dim sr As Integer = dt2.Rows.Count
-        Dim cl As Integer = dt2.ColumnCount
 
         Dim cnt As Integer = 0
 
@@ -160,7 +157,6 @@ pls:
 
             Dim data As String = ""
             Dim rw As Integer = dt3.Rows.Count
-            Dim cl As Integer = dt3.ColumnCount
 
             For r As Integer = 0 To rw - 1
 
@@ -240,7 +236,6 @@ pls:
             newkeywords.Clear()
             keywords.Clear()
             Dim sr As Integer = dt2.Rows.Count
-            Dim cl As Integer = dt2.ColumnCount
             Dim cnt As Integer = 0
 
             For i As Integer = 0 To sr - 1
@@ -277,7 +272,6 @@ pls:
                 Dim source As String = ""
                 Dim enkey As String = System.Web.HttpUtility.UrlEncode(key)
                 Dim ykey As String = ""
-                Dim gkey As String = ""
                 Dim yurl As String = "http://search.yahoo.co.jp/search?p=" & enkey
                 If getwebpagesource(yurl, source, "utf-8") = False Then
                 Else
@@ -307,7 +301,6 @@ pls:
                         End If
                         mat = mat.NextMatch
                     End While
-                    gkey = removetag0(gkey)
                 End If
             End If
 
@@ -367,7 +360,6 @@ pls:
         Dim source As String = ""
         Dim enkey As String = System.Web.HttpUtility.UrlEncode(keyword)
         Dim ykey As String = ""
-        Dim gkey As String = ""
         Dim yurl As String = "http://search.yahoo.co.jp/search?p=" & enkey
         If getwebpagesource(yurl, source, "utf-8") = False Then
         Else
@@ -391,7 +383,6 @@ pls:
                 End If
                 mat = mat.NextMatch
             End While
-            gkey = removetag0(gkey)
         End If
 
         System.Threading.Thread.Sleep(500)
@@ -401,7 +392,6 @@ pls:
         Dim source As String = ""
         Dim enkey As String = System.Web.HttpUtility.UrlEncode(keyword)
         Dim ykey As String = ""
-        Dim gkey As String = ""
         Dim yurl As String = "http://search.yahoo.co.jp/search?p=" & enkey
         If getwebpagesource(yurl, source, "utf-8") = False Then
         Else
@@ -425,7 +415,6 @@ pls:
                 End If
                 mat = mat.NextMatch
             End While
-            gkey = removetag0(gkey)
         End If
 
         System.Threading.Thread.Sleep(500)
@@ -436,7 +425,6 @@ pls:
         Dim source As String = ""
         Dim enkey As String = System.Web.HttpUtility.UrlEncode(keyword)
         Dim kcount As String = ""
-        Dim gkey As String = ""
         Dim yurl As String = ""
         yurl = "http://search.yahoo.co.jp/search?p=" & enkey
         If getwebpagesource(yurl, source, "utf-8") = False Then
@@ -464,7 +452,6 @@ pls:
         Dim Title As String = InputBox("サイトタイトルを入力してください")
         Dim site As String = InputBox("サイトURLを入力してください")
         Dim sr As Integer = dt2.Rows.Count
-        Dim cl As Integer = dt2.ColumnCount
 
         Dim cnt As Integer = 0
 
@@ -494,7 +481,6 @@ pls:
 
             Dim data As String = ""
             Dim rw As Integer = dt3.Rows.Count
-            Dim cl2 As Integer = dt3.ColumnCount
 
             For r As Integer = 0 To rw - 1
 
@@ -525,7 +511,6 @@ pls:
 
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         For cnt As Integer = 0 To dt2.Rows.Count - 1
-            Dim chk As String = dt2.Item(0, cnt).Value
             If dt2.Item(0, cnt).Value = True Then
 
                 dt2.Item(0, cnt).Value = False
@@ -537,7 +522,6 @@ pls:
 
         Next
         For cnt As Integer = 0 To dt3.Rows.Count - 1
-            Dim chk As String = dt3.Item(0, cnt).Value
             If dt3.Item(0, cnt).Value = True Then
 
                 dt3.Item(0, cnt).Value = False
@@ -559,7 +543,6 @@ pls:
             Exit Sub
         End If
         Dim sr As Integer = dt3.Rows.Count
-        Dim cl As Integer = dt3.ColumnCount
 
         Dim cnt As Integer = 0
 
@@ -581,7 +564,6 @@ pls:
 
             Dim data As String = ""
             Dim rw As Integer = dt3.Rows.Count
-            Dim cll As Integer = dt3.ColumnCount
 
             For r As Integer = 0 To rw - 1
 
@@ -719,7 +701,6 @@ pls:
 
                 Dim data As String = ""
                 Dim rw As Integer = dt3.Rows.Count
-                Dim cl As Integer = dt3.ColumnCount
 
                 For r As Integer = 0 To rw - 1
 

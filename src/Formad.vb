@@ -87,7 +87,7 @@ Public Class Formad
                 ' Load does not return until the page reports Complete. DoEvents keeps messages
                 ' flowing so the browser can progress.
                 While Not (Wb.ReadyState = WebBrowserReadyState.Complete)
-                    Debug.Print(CStr(Wb.ReadyState))
+                    Debug.Print(Wb.ReadyState)
                     System.Windows.Forms.Application.DoEvents()
                 End While
 
